@@ -306,6 +306,7 @@ Partial Class Form1
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "Form1"
+        Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "VideoPaper v1.04a by Maren Holt"
         Me.ContextMenuStrip1.ResumeLayout(False)

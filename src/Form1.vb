@@ -23,6 +23,10 @@ Public Class Form1
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         On Error Resume Next
+        ' Mono raises Load again each time the window is made anew (ShowInTaskbar); the start runs once.
+        Static Geladen As Boolean
+        If Geladen Then Exit Sub
+        Geladen = True
 
         With NotifyIcon1
             .Text = "VideoPaper"
@@ -48,6 +52,7 @@ Public Class Form1
         Me.WindowState = FormWindowState.Minimized
         Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
         Me.ShowInTaskbar = False
+        Me.BeginInvoke(New MethodInvoker(AddressOf MinimizeToTray))
 
         Dim test1 As String = File.ReadAllText(INI.Pfad)
 
@@ -109,6 +114,18 @@ Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' Under Mono a tool window does not minimize, and a minimize asked before the window manager
+    ''' has the window is lost; there the window, once up, is made anew as a plain one and minimized.
+    ''' </summary>
+    Private Sub MinimizeToTray()
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        Me.FormBorderStyle = FormBorderStyle.FixedSingle
+        Me.WindowState = FormWindowState.Normal
+        If Me.ShowInTaskbar Then Me.ShowInTaskbar = False Else Me.RecreateHandle()
+        Me.WindowState = FormWindowState.Minimized
+    End Sub
+
+    ''' <summary>
     ''' Minimizing also drops the taskbar button, leaving only the tray icon.
     ''' </summary>
     Private Sub Form1_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.SizeChanged
@@ -125,8 +142,8 @@ Public Class Form1
 
     Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
         If Me.WindowState = FormWindowState.Minimized Then
-            Me.WindowState = FormWindowState.Normal
             Me.FormBorderStyle = FormBorderStyle.FixedSingle
+            Me.WindowState = FormWindowState.Normal
             Me.ShowInTaskbar = True
         End If
     End Sub
@@ -266,11 +283,13 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
         On Error Resume Next
         Dim closingEvent As FormClosingEventArgs = DirectCast(e, FormClosingEventArgs)
 
-        ' On Windows shutdown nothing is saved and the close is not cancelled.
+        ' On Windows shutdown nothing is saved and the close is not cancelled; neither is the close
+        ' that Application.Exit (Quit) asks for.
+        If closingEvent.CloseReason = CloseReason.ApplicationExitCall Then Return
         If closingEvent.CloseReason = CloseReason.WindowsShutDown Then
             Application.Exit()
             Return
@@ -314,6 +333,7 @@ Public Class Form1
 
         Me.WindowState = FormWindowState.Minimized
         Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
+        Me.BeginInvoke(New MethodInvoker(AddressOf MinimizeToTray))
 
         ' Closing the window only saves settings and minimizes; cancelling keeps the app running
         ' in the tray.

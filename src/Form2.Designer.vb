@@ -64,6 +64,7 @@ Partial Class Form2
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.MP)
         Me.Name = "Form2"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "VideoOverlay"
         CType(Me.MP, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
