@@ -1,26 +1,27 @@
 #!/usr/bin/env bash
 # Builds VideoPaper with its stand-ins and starts it: `./run.sh` starts the program, `./run.sh test`
-# runs the tests. Starts Xvfb when no display is set, then openbox, trayer and the WorkerW stand-in.
+# builds and runs the tests. Starts Xvfb when no display is set, then openbox, trayer and the
+# WorkerW stand-in, and gives Mono's registry the keys of a Windows profile.
 set -e
 cd "$(dirname "$0")"
 mkdir -p stubs/bin
 gcc -shared -fPIC -O2 -o stubs/bin/libuser32.so stubs/user32.c -lX11
 gcc -O2 -o stubs/bin/workerw stubs/workerw.c -lX11
 export LD_LIBRARY_PATH="$PWD/stubs/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}" MONO_IOMAP=all
-trap 'kill $(jobs -p) 2>/dev/null' EXIT
+trap 'kill $(jobs -p) 2> /dev/null' EXIT
 if [ -z "$DISPLAY" ]; then
     export DISPLAY=:99
     Xvfb :99 -screen 0 1280x800x24 -nolisten tcp &
     sleep 1
 fi
-# Mono's registry gets the keys that every Windows profile has.
 reg="$HOME/.mono/registry/CurrentUser"
 mkdir -p "$reg/software/microsoft/windows/currentversion/run" "$reg/control panel/desktop"
 desktop="$reg/control panel/desktop/values.xml"
-grep -qs '"WallPaper"' "$desktop" || printf '<values>\n<value name="WallPaper"\ntype="string">%s</value>\n</values>\n' "$HOME/wallpaper.jpg" > "$desktop"
+grep -qs '"WallPaper"' "$desktop" ||
+    printf '<values>\n<value name="WallPaper"\ntype="string">%s</value>\n</values>\n' "$HOME/wallpaper.jpg" > "$desktop"
 stubs/bin/workerw &
-pgrep -x openbox > /dev/null || openbox &
-pgrep -x trayer > /dev/null || trayer --edge bottom --align right --widthtype request --height 24 &
+pgrep -x openbox > /dev/null || { openbox & }
+pgrep -x trayer > /dev/null || { trayer --edge bottom --align right --widthtype request --height 24 & }
 sleep 1
 if [ "$1" = test ]; then
     dotnet test tests

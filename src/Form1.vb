@@ -52,7 +52,6 @@ Public Class Form1
         Me.WindowState = FormWindowState.Minimized
         Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
         Me.ShowInTaskbar = False
-        Me.BeginInvoke(New MethodInvoker(AddressOf MinimizeToTray))
 
         Dim test1 As String = File.ReadAllText(INI.Pfad)
 
@@ -111,6 +110,10 @@ Public Class Form1
             NotifyIcon1.ShowBalloonTip(3000)
         End If
 
+    End Sub
+
+    Private Sub Form1_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        Me.BeginInvoke(New MethodInvoker(AddressOf MinimizeToTray))
     End Sub
 
     ''' <summary>
@@ -255,6 +258,9 @@ Public Class Form1
         ' Restores the wallpaper path read at startup. UPDATEINIFILE writes it to the user profile
         ' so it persists.
         SystemParametersInfo(SETDESKWALLPAPER, 0, Location, UPDATEINIFILE)
+        ' Taken from the tray now: under Mono its finalizer, run after the display is gone, ends the
+        ' program with an error.
+        NotifyIcon1.Dispose()
 
         Exit Sub
     End Sub

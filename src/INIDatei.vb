@@ -11,8 +11,8 @@ Public Class INIDatei
     End Sub
 
     ''' <summary>
-    ''' Gives the key's value, or the default when the file, the section or the key is missing. As
-    ''' with a buffer of Groesse characters, at most Groesse - 1 characters come back.
+    ''' Gives the key's value, or the default when the file, the section or the key is missing.
+    ''' Groesse, the buffer the Windows call would fill, is more than any value here needs.
     ''' </summary>
     Public Function WertLesen(ByVal Sektion As String, ByVal Schluessel As String, ByVal Standard As String, ByVal Groesse As Integer) As String
         Dim Wert As String = Standard
@@ -21,7 +21,6 @@ Public Class INIDatei
             Dim Zeile As Integer = SchluesselZeile(Zeilen, Sektion, Schluessel, Nothing)
             If Zeile >= 0 Then Wert = Zeilen(Zeile).Split(New Char() {"="c}, 2)(1).Trim()
         End If
-        If Wert.Length >= Groesse Then Wert = Wert.Substring(0, Math.Max(Groesse - 1, 0))
         Return Wert
     End Function
 
