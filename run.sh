@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Builds VideoPaper with its stand-ins and starts it: `./run.sh` starts the program, `./run.sh test`
-# builds and runs the tests. Starts Xvfb when no display is set, then openbox, trayer and the
-# WorkerW stand-in, and gives Mono's registry the keys of a Windows profile.
+# builds and runs the tests. With no display set it starts Xvfb with openbox and trayer; then the
+# WorkerW stand-in, and it gives Mono's registry the keys of a Windows profile.
 set -e
 cd "$(dirname "$0")"
 mkdir -p stubs/bin
@@ -13,6 +13,8 @@ if [ -z "$DISPLAY" ]; then
     export DISPLAY=:99
     Xvfb :99 -screen 0 1280x800x24 -nolisten tcp &
     sleep 1
+    openbox &
+    trayer --edge bottom --align right --widthtype request --height 24 &
 fi
 reg="$HOME/.mono/registry/CurrentUser"
 mkdir -p "$reg/software/microsoft/windows/currentversion/run" "$reg/control panel/desktop"
@@ -20,8 +22,6 @@ desktop="$reg/control panel/desktop/values.xml"
 grep -qs '"WallPaper"' "$desktop" ||
     printf '<values>\n<value name="WallPaper"\ntype="string">%s</value>\n</values>\n' "$HOME/wallpaper.jpg" > "$desktop"
 stubs/bin/workerw &
-pgrep -x openbox > /dev/null || { openbox & }
-pgrep -x trayer > /dev/null || { trayer --edge bottom --align right --widthtype request --height 24 & }
 sleep 1
 if [ "$1" = test ]; then
     dotnet test tests
