@@ -14,10 +14,10 @@ Module Desktop
         "[Panel_B]" & vbLf & "Width=400" & vbLf & "Height=300" & vbLf & "Top=240" & vbLf & "Left=500" & vbLf & "Video=/videos/b.mp4" & vbLf
 
     ''' <summary>
-    ''' Closes what an earlier start left open, then shows Form1's default instance, the one the
-    ''' program starts, on a Settings.ini holding text.
+    ''' Closes what an earlier start left open, then gives Form1's default instance, the one the
+    ''' program starts, a Settings.ini holding text.
     ''' </summary>
-    Public Function Start(ByVal text As String) As Form1
+    Public Function Prepare(ByVal text As String) As Form1
         For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
             open.Dispose()
         Next
@@ -26,6 +26,11 @@ Module Desktop
         File.WriteAllText(ini, text)
         Dim form As Form1 = VideoPaper.My.MyProject.Forms.Form1
         form.INI = New INIDatei(ini)
+        Return form
+    End Function
+
+    Public Function Start(ByVal text As String) As Form1
+        Dim form As Form1 = Prepare(text)
         form.Show()
         Pump(500)
         Return form
@@ -69,11 +74,32 @@ Module Desktop
         Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
     End Function
 
-    ''' <summary>The names of the X windows directly inside window, as xwininfo lists them.</summary>
-    Public Function XChildren(ByVal window As Integer) As String
-        Using xwininfo As Process = Process.Start(New ProcessStartInfo("xwininfo", "-children -id " & window) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    ''' <summary>What xwininfo says of the X window: with "-children ", the names of those in it.</summary>
+    Public Function XWindow(ByVal window As Long, Optional ByVal options As String = "") As String
+        Using xwininfo As Process = Process.Start(New ProcessStartInfo("xwininfo", options & "-id " & window) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Return xwininfo.StandardOutput.ReadToEnd()
         End Using
+    End Function
+
+    Public Function OnScreen(ByVal form As Form) As Boolean
+        Return XWindow(form.Handle.ToInt64()).Contains("IsViewable")
+    End Function
+
+    ''' <summary>
+    ''' Runs a message loop, as the program does, until something ends it; False when that takes
+    ''' more than five seconds.
+    ''' </summary>
+    Public Function RunUntilExit() As Boolean
+        Dim ended As Boolean = True
+        Using guard As New Timer With {.Interval = 5000}
+            AddHandler guard.Tick, Sub()
+                                       ended = False
+                                       Application.ExitThread()
+                                   End Sub
+            guard.Start()
+            Application.Run(New ApplicationContext())
+        End Using
+        Return ended
     End Function
 
     ''' <summary>What native code prints on standard output while act runs.</summary>

@@ -5,12 +5,25 @@ Public Class JobTests
 
     <Fact>
     Public Sub Start_ShowsTheTrayIconTheSavedChoicesAndTheFirstRunMessageOnce()
+        Dim form As Form1 = Prepare("[Settings]" & vbLf & "FirstRun=TRUE" & vbLf & "Autostart=TRUE" & vbLf & "Notifications=TRUE" & vbLf)
         Dim message As String = Nothing
         Answer(Sub(box)
                    message = MessageText(box)
                    box.DialogResult = DialogResult.OK
                End Sub)
-        Dim form As Form1 = Start("[Settings]" & vbLf & "FirstRun=TRUE" & vbLf & "Autostart=TRUE" & vbLf & "Notifications=TRUE" & vbLf)
+        ' Started as the program starts; once the window is in the tray, or after ten seconds, Quit.
+        Dim inTray As Boolean
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        Dim watch As New Timer With {.Interval = 200}
+        AddHandler watch.Tick, Sub()
+                                   inTray = form.WindowState = FormWindowState.Minimized AndAlso Not OnScreen(form)
+                                   If Not inTray AndAlso Date.Now < deadline Then Return
+                                   watch.Dispose()
+                                   form.QuitToolStripMenuItem.PerformClick()
+                               End Sub
+        AddHandler form.Shown, Sub() watch.Start()
+        VideoPaper.My.MyProject.Application.Run(New String() {})
+        Assert.True(inTray)
         Assert.Equal("Boom!", message)
         Assert.Equal("FALSE", form.INI.WertLesen("Settings", "FirstRun", "", 1024))
         Assert.True(form.AutoStartCheck.Checked)
@@ -19,7 +32,6 @@ Public Class JobTests
         Assert.Equal("VideoPaper", form.NotifyIcon1.Text)
         Assert.True(form.NotifyIcon1.Visible)
         Assert.False(form.ShowInTaskbar)
-        Assert.True(PumpUntil(Function() form.WindowState = FormWindowState.Minimized))
     End Sub
 
     <Fact>
@@ -32,8 +44,8 @@ Public Class JobTests
         Assert.Equal("/videos/a.mp4", a.MP.URL)
         Assert.Equal(0, a.MP.settings.volume)
         Assert.True(a.MP.settings.getMode("loop"))
-        Assert.Contains("""A""", XChildren(form.WorkerHandle))
-        Assert.Contains("""B""", XChildren(form.WorkerHandle))
+        Assert.Contains("""A""", XWindow(form.WorkerHandle, "-children "))
+        Assert.Contains("""B""", XWindow(form.WorkerHandle, "-children "))
         Assert.Equal({"A", "B"}, form.ComboBox1.Items.Cast(Of String))
         Assert.Equal("A", form.ComboBox1.Text)
         Assert.Equal({"320", "200", "20", "10"}, {form.TextBox1.Text, form.TextBox2.Text, form.TextBox4.Text, form.TextBox3.Text})
@@ -43,16 +55,18 @@ Public Class JobTests
     Public Sub TrayMenu_SettingsShowsTheWindowAndQuitSetsTheWallpaperBack()
         Dim form As Form1 = Start(Plain)
         form.SettingsToolStripMenuItem.PerformClick()
-        Assert.True(PumpUntil(Function() form.WindowState = FormWindowState.Normal))
+        Assert.True(PumpUntil(Function() form.WindowState = FormWindowState.Normal AndAlso OnScreen(form)))
         Assert.Equal(FormBorderStyle.FixedSingle, form.FormBorderStyle)
         Assert.True(form.ShowInTaskbar)
         Assert.True(form.Visible)
         Dim wallpaper As Object = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\Desktop").GetValue("WallPaper")
         ' Quit ends the message loop, and the program's exit comes once the loop has run out.
+        Dim ended As Boolean
         Dim output As String = NativeOutput(Sub()
                                                 form.QuitToolStripMenuItem.PerformClick()
-                                                Application.Run(New ApplicationContext())
+                                                ended = RunUntilExit()
                                             End Sub)
+        Assert.True(ended)
         Assert.Contains("SPI_SETDESKWALLPAPER " & CStr(wallpaper), output)
     End Sub
 
@@ -66,7 +80,7 @@ Public Class JobTests
         form.Button2.PerformClick()
         Assert.Equal(FormBorderStyle.None, Panel("C").FormBorderStyle)
         Assert.Equal("C", form.ComboBox1.Text)
-        Assert.Contains("""C""", XChildren(form.WorkerHandle))
+        Assert.Contains("""C""", XWindow(form.WorkerHandle, "-children "))
 
         Dim message As String = Nothing
         Answer(Sub(box)
@@ -158,7 +172,7 @@ Public Class JobTests
         Assert.False(form.IsDisposed)
         Assert.Equal({"[Settings]", "Autostart=TRUE", "Notifications=FALSE", "[Panel_A]", "Top=20", "Left=55", "Width=320", "Height=200", "Video=/videos/a.mp4"},
                      File.ReadAllLines(form.INI.Pfad))
-        Assert.True(PumpUntil(Function() form.WindowState = FormWindowState.Minimized))
+        Assert.True(PumpUntil(Function() form.WindowState = FormWindowState.Minimized AndAlso Not OnScreen(form)))
     End Sub
 
     <Fact>
@@ -171,7 +185,7 @@ Public Class JobTests
                 Assert.True(PumpUntil(Function() form.WorkerHandle <> oldHandle AndAlso oldA.IsDisposed AndAlso Application.OpenForms.OfType(Of Form2).Count() = 2))
                 Assert.Equal(form.WorkerHandle, Panel("A").Tag)
                 Assert.Equal(New Rectangle(500, 240, 400, 300), Panel("B").Bounds)
-                Assert.Contains("""B""", XChildren(form.WorkerHandle))
+                Assert.Contains("""B""", XWindow(form.WorkerHandle, "-children "))
                 Assert.Equal({"A", "B"}, form.ComboBox1.Items.Cast(Of String))
             Finally
                 workerW.Kill()
