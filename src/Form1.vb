@@ -145,6 +145,7 @@ Public Class Form1
 
     Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
         If Me.WindowState = FormWindowState.Minimized Then
+            ' The border first: under Mono it reads back a state the window manager has not yet changed.
             Me.FormBorderStyle = FormBorderStyle.FixedSingle
             Me.WindowState = FormWindowState.Normal
             Me.ShowInTaskbar = True

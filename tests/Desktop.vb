@@ -114,9 +114,15 @@ Module Desktop
         Return File.ReadAllText(captured)
     End Function
 
-    ''' <summary>Starts another desktop stand-in, as a restarted Explorer makes a new WorkerW.</summary>
-    Public Function NewWorkerW() As Process
-        Return Process.Start(Path.Combine(Path.GetDirectoryName(GetType(Desktop).Assembly.Location), "..", "..", "..", "..", "stubs", "bin", "workerw"))
-    End Function
+    ''' <summary>Runs act while another desktop stand-in runs, as a restarted Explorer makes a new WorkerW.</summary>
+    Public Sub WithNewWorkerW(ByVal act As Action)
+        Using workerW As Process = Process.Start(Path.Combine(Path.GetDirectoryName(GetType(Desktop).Assembly.Location), "..", "..", "..", "..", "stubs", "bin", "workerw"))
+            Try
+                act()
+            Finally
+                workerW.Kill()
+            End Try
+        End Using
+    End Sub
 
 End Module

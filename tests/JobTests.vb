@@ -180,17 +180,13 @@ Public Class JobTests
         Dim form As Form1 = Start(TwoPanels)
         Dim oldA As Form2 = Panel("A")
         Dim oldHandle As Integer = form.WorkerHandle
-        Using workerW As Process = NewWorkerW()
-            Try
-                Assert.True(PumpUntil(Function() form.WorkerHandle <> oldHandle AndAlso oldA.IsDisposed AndAlso Application.OpenForms.OfType(Of Form2).Count() = 2))
-                Assert.Equal(form.WorkerHandle, Panel("A").Tag)
-                Assert.Equal(New Rectangle(500, 240, 400, 300), Panel("B").Bounds)
-                Assert.Contains("""B""", XWindow(form.WorkerHandle, "-children "))
-                Assert.Equal({"A", "B"}, form.ComboBox1.Items.Cast(Of String))
-            Finally
-                workerW.Kill()
-            End Try
-        End Using
+        WithNewWorkerW(Sub()
+                           Assert.True(PumpUntil(Function() form.WorkerHandle <> oldHandle AndAlso oldA.IsDisposed AndAlso Application.OpenForms.OfType(Of Form2).Count() = 2))
+                           Assert.Equal(form.WorkerHandle, Panel("A").Tag)
+                           Assert.Equal(New Rectangle(500, 240, 400, 300), Panel("B").Bounds)
+                           Assert.Contains("""B""", XWindow(form.WorkerHandle, "-children "))
+                           Assert.Equal({"A", "B"}, form.ComboBox1.Items.Cast(Of String))
+                       End Sub)
     End Sub
 
     <Fact>
@@ -199,15 +195,11 @@ Public Class JobTests
         Dim windows As New ArrayList
         getWindowList(windows)
         Dim before As Integer = windows.Cast(Of String).Count(Function(w) w.StartsWith("WorkerW, "))
-        Using workerW As Process = NewWorkerW()
-            Try
-                Assert.True(PumpUntil(Function() getWindowList(windows) AndAlso windows.Cast(Of String).Count(Function(w) w.StartsWith("WorkerW, ")) = before + 1))
-                Dim last As String = windows.Cast(Of String).Last(Function(w) w.StartsWith("WorkerW, "))
-                Assert.True(PumpUntil(Function() form.WorkerHandle = CInt(last.Split(","c)(1))))
-            Finally
-                workerW.Kill()
-            End Try
-        End Using
+        WithNewWorkerW(Sub()
+                           Assert.True(PumpUntil(Function() getWindowList(windows) AndAlso windows.Cast(Of String).Count(Function(w) w.StartsWith("WorkerW, ")) = before + 1))
+                           Dim last As String = windows.Cast(Of String).Last(Function(w) w.StartsWith("WorkerW, "))
+                           Assert.True(PumpUntil(Function() form.WorkerHandle = CInt(last.Split(","c)(1))))
+                       End Sub)
     End Sub
 
     <Fact>
