@@ -61,9 +61,9 @@ Public Class Form1
         Using reader As StreamReader = New StreamReader(INI.Pfad)
             While reader.EndOfStream = False
                 Dim line As String = reader.ReadLine()
-                ' Any line containing "Panel" is taken as a section header. "[Panel_Left]" yields
-                ' the name "Left", which becomes the form title used to find the panel later.
-                If line.Contains("Panel") Then
+                ' Each "[Panel_" section header makes a panel. "[Panel_Left]" yields the name
+                ' "Left", which becomes the form title used to find the panel later.
+                If line.StartsWith("[Panel_") Then
                     Dim t As String = Replace(line, "[Panel_", "")
                     t = Replace(t, "]", "")
                     Dim newForm As Form2 = New Form2
@@ -217,6 +217,7 @@ Public Class Form1
         ' Per-user Run key; Windows starts the stored path at logon.
         regKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
         regKey.SetValue(name, path)
+        regKey.Close()
     End Sub
 
     Private Sub RemoveCurrentKey(ByVal name As String)
@@ -224,6 +225,7 @@ Public Class Form1
         regKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
         ' False makes a missing value a no-op instead of an error.
         regKey.DeleteValue(name, False)
+        regKey.Close()
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -323,7 +325,7 @@ Public Class Form1
 
 
         For Each singleForm As Form In Application.OpenForms
-            If singleForm.Text = "Settings" OrElse singleForm Is Me Then
+            If TypeOf singleForm IsNot Form2 Then
                 Continue For
             Else
                 INI.WertSchreiben("Panel_" & singleForm.Text, "Top", singleForm.Top)
@@ -331,7 +333,7 @@ Public Class Form1
                 INI.WertSchreiben("Panel_" & singleForm.Text, "Width", singleForm.Width)
                 INI.WertSchreiben("Panel_" & singleForm.Text, "Height", singleForm.Height)
                 Dim myPanel As Form2
-                ' Every open form other than "Settings" and this one is treated as a panel.
+                ' Every open Form2 is a panel, whatever its name.
                 myPanel = singleForm
                 INI.WertSchreiben("Panel_" & singleForm.Text, "Video", myPanel.MP.URL)
 
@@ -380,7 +382,7 @@ Public Class Form1
             Using reader As StreamReader = New StreamReader(INI.Pfad)
                 While reader.EndOfStream = False
                     Dim line As String = reader.ReadLine()
-                    If line.Contains("Panel") Then
+                    If line.StartsWith("[Panel_") Then
                         Dim t As String = Replace(line, "[Panel_", "")
                         t = Replace(t, "]", "")
                         Dim newForm As Form2 = New Form2

@@ -28,14 +28,14 @@ Module modEnumWindows
         Return True
     End Function
 
-    Public Function getWindowList(ByRef wList As ArrayList, Optional ByVal errorMessage As String = "") As Boolean
+    Public Function getWindowList(ByRef wList As ArrayList, Optional ByRef errorMessage As String = "") As Boolean
         windowList.Clear()
         Try
             EnumWindows(AddressOf EnumWindowProc, 0)
             getWindowList = True
         Catch ex As Exception
             getWindowList = False
-            errorMessage = errMessage
+            errorMessage = ex.Message
             Exit Function
         End Try
         ' The caller gets the module's own list, which the next call clears and refills.
