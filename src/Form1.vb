@@ -13,7 +13,7 @@ Public Class Form1
     ''' </summary>
     Public INI As New INIDatei(Application.StartupPath + "\Settings.ini")
     Public WorkerHandle As Integer
-    Private Location As String
+    Private WallpaperLocation As String
 
     ''' <summary>
     ''' SPI_SETDESKWALLPAPER and SPIF_UPDATEINIFILE for SystemParametersInfo.
@@ -34,7 +34,7 @@ Public Class Form1
         End With
 
         ' Read before any panel is shown so OnApplicationExit can put it back.
-        Location = GetCurrentWallpaper()
+        WallpaperLocation = GetCurrentWallpaper()
 
         getWindows()
 
@@ -260,7 +260,7 @@ Public Class Form1
 
         ' Restores the wallpaper path read at startup. UPDATEINIFILE writes it to the user profile
         ' so it persists.
-        SystemParametersInfo(SETDESKWALLPAPER, 0, Location, UPDATEINIFILE)
+        SystemParametersInfo(SETDESKWALLPAPER, 0, WallpaperLocation, UPDATEINIFILE)
         ' Taken from the tray now: under Mono its finalizer, run after the display is gone, ends the
         ' program with an error.
         NotifyIcon1.Dispose()
