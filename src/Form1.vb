@@ -53,11 +53,6 @@ Public Class Form1
         Me.FormBorderStyle = FormBorderStyle.SizableToolWindow
         Me.ShowInTaskbar = False
 
-        Dim test1 As String = File.ReadAllText(INI.Pfad)
-
-        Dim paneln As Integer = test1.Split("Panel").Length - 1
-
-
         Using reader As StreamReader = New StreamReader(INI.Pfad)
             While reader.EndOfStream = False
                 Dim line As String = reader.ReadLine()
