@@ -1,9 +1,9 @@
 Imports System.Text
 
 Module modEnumWindows
-    Public Declare Function EnumWindows Lib "user32" (ByVal x As MyDelegateCallBack, ByVal y As Integer) As Integer
+    Public Declare Function EnumWindows Lib "user32" (ByVal lpEnumFunc As MyDelegateCallBack, ByVal lParam As Integer) As Integer
     Public Declare Auto Function GetClassName Lib "user32" (ByVal hWnd As IntPtr, ByVal lpClassName As StringBuilder, ByVal nMaxCount As Integer) As Integer
-    Public Declare Auto Function GetWindowText Lib "user32" (ByVal hWnd As IntPtr, ByVal lpClassName As StringBuilder, ByVal nMaxCount As Integer) As Integer
+    Public Declare Auto Function GetWindowText Lib "user32" (ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer) As Integer
 
     Private windowList As New ArrayList
     Private errMessage As String
